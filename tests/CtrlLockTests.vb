@@ -38,6 +38,7 @@ Public Class CtrlLockTests
     Public Sub LockShowsTheValueAndUnlockBringsTheEditorBack()
         Dim c = Host(CtrlLock.enumCtrlType.ComboBox, "Apple", "Banana")
         c.GetComboBox.SelectedIndex = 1
+        Locked(c).Text = ""
         c.CtrlEnable = False
         Assert.False(c.GetComboBox.Visible)
         Assert.True(Locked(c).Visible)
