@@ -39,7 +39,7 @@ Partial Public Class CtrlLock
             CtrlTraffic()
             If Value = enumCtrlType.DateTime Then
                 txtlock.MaxLength = 512
-            ElseIf value = enumCtrlType.ComboBox Then
+            ElseIf Value = enumCtrlType.ComboBox Then
                 txtlock.MaxLength = cbLock.MaxLength
             End If
 
