@@ -12,10 +12,7 @@ Partial Public Class CtrlLock
     ''' are not updated. Set the properties instead.
     ''' </summary>
     Public bCtrlEnable As Boolean = True                                        '是否可以编辑
-    ''' <summary>
-    ''' The default of 1 is enumCtrlType.ComboBox, so the enum values must keep their numbers.
-    ''' </summary>
-    Public nCtrlType As Integer = 1                                             '显示类型   
+    Public nCtrlType As Integer = enumCtrlType.ComboBox                         '显示类型   
     Public szCtrlInvalidText As String = ""                                     '挂起的文字
 
     Private Sub CtrlLock_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
