@@ -195,13 +195,13 @@ Partial Public Class CtrlLock
         End If
     End Function
 
-#Region "--CtrlLock 事件--"
+#Region "--CtrlLock 类型枚举--"
     Public Enum enumCtrlType                                                    '类型枚举
         DateTime = 0                                                '时间
         ComboBox = 1                                                '下拉
     End Enum
 #End Region
-#Region " dpLock 事件 "
+#Region " CtrlLock 事件 "
     ''' <summary>
     ''' All three controls are stacked at the origin at full width, so whichever one is visible
     ''' fills the control. Heights are left unchanged.
